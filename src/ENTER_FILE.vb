@@ -135,7 +135,7 @@ Public Class ENTER_FILE
         Try
 
             ReadData = StReader.ReadLine
-            If (ReadData <> "") AndAlso (ReadData = Nothing) Then
+            If ReadData Is Nothing Then
                 iEof = 1
                 ReadData = ""
                 Exit Function

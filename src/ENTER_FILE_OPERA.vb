@@ -79,17 +79,17 @@ Public Class ENTER_FILE_OPERA
   End Sub
 
   ''' <summary>
-  ''' Reads one line. At the end of the stream ReadLine gives Nothing, and any exception from it
-  ''' returns False.
+  ''' Reads one line. At the end of the stream it returns False with iEOF 1, and any exception from
+  ''' ReadLine returns False.
   ''' </summary>
-  Function FileRead(ByRef ReadData As String, ByVal iEOF As Integer) As Boolean
+  Function FileRead(ByRef ReadData As String, ByRef iEOF As Integer) As Boolean
 
     Dim functionReturnValue As Boolean = False
 
     Try
       iEOF = 0
       ReadData = StReader.ReadLine
-      If ReadData <> ("") AndAlso ReadData = Nothing Then
+      If ReadData Is Nothing Then
         ReadData = ""
         iEOF = 1
         Exit Function

@@ -80,14 +80,14 @@ Public Class ENTER_FILE_UTF8
   End Sub
 
   ''' <summary>ファイルを読込</summary>
-  Function FileRead(ByRef ReadData As String, ByVal iEOF As Integer) As Boolean
+  Function FileRead(ByRef ReadData As String, ByRef iEOF As Integer) As Boolean
 
     Dim functionReturnValue As Boolean = False
 
     Try
       iEOF = 0
       ReadData = StReader.ReadLine
-      If ReadData <> ("") AndAlso ReadData = Nothing Then
+      If ReadData Is Nothing Then
         ReadData = ""
         iEOF = 1
         Exit Function
