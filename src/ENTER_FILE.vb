@@ -98,9 +98,7 @@ Public Class ENTER_FILE
     Try
 
       ReadData = StReader.ReadLine
-      ' VB treats Nothing and "" as equal here, so a blank line returns False just as the end of
-      ' the file does.
-      If ReadData = Nothing Then
+      If ReadData Is Nothing Then
         ReadData = ""
         Exit Function
       End If

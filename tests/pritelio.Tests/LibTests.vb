@@ -20,12 +20,20 @@ Public Class LibTests
 
         Assert.True(pFile.FilOpen(ENTER_FILE.FILE_MODE_WRITE))
         Assert.True(pFile.FileWrite("お気に入り"))
+        Assert.True(pFile.FileWrite(""))
+        Assert.True(pFile.FileWrite("end"))
         pFile.FilClose()
         Assert.Equal({&H82, &HA8, &H8B, &H43}, File.ReadAllBytes(pstrFile).Take(4).Select(Function(b) CInt(b)))
 
         Assert.True(pFile.FilOpen(ENTER_FILE.FILE_MODE_READ))
         Assert.True(pFile.FileRead2(pstrLine, pintEof))
         Assert.Equal("お気に入り", pstrLine)
+        ' A blank line is a line read, not the end of the file.
+        Assert.True(pFile.FileRead(pstrLine))
+        Assert.Equal("", pstrLine)
+        Assert.True(pFile.FileRead(pstrLine))
+        Assert.Equal("end", pstrLine)
+        Assert.False(pFile.FileRead(pstrLine))
         Assert.False(pFile.FileRead2(pstrLine, pintEof))
         Assert.Equal(1, pintEof)
         pFile.FilClose()
