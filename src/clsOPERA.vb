@@ -23,6 +23,7 @@ Public Class clsOPERA
                 ' ENTER_FILE.FILE_MODE_READ is 1, the same value as
                 ' ENTER_FILE_OPERA.FILE_MODE_READ.
                 If oENTER_FILE.FilOpen(ENTER_FILE.FILE_MODE_READ) = False Then
+                    functionReturnValue = False
                     Exit Try
                 End If
             End If
@@ -107,9 +108,10 @@ Public Class clsOPERA
             functionReturnValue = False
             Exit Function
         Finally
-            ' Runs on every exit, including Exit Try and the catch path, so iOpenFlg is 1 when the
-            ' function returns.
-            If obStructure.iOpenFlg = 0 Then
+            ' Runs on every exit, including Exit Try and the catch path, so iOpenFlg is 1 after a
+            ' call that returns True. A first call that fails leaves it 0, so the next call opens
+            ' the file again.
+            If obStructure.iOpenFlg = 0 AndAlso functionReturnValue Then
                 obStructure.iOpenFlg = 1
             End If
         End Try
