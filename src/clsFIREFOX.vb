@@ -60,9 +60,9 @@ Public Class clsFIREFOX
                         matchResult = matchResult.NextMatch()
                     Loop
 
-                End If
+                    bc_Rtn = True
 
-                bc_Rtn = True
+                End If
 
             End If
 
