@@ -31,15 +31,17 @@ Public Class FavListTests
         Dim pstrDir As String = Path.Combine(pstrUser, "Opera", "Opera", "profile")
         Directory.CreateDirectory(pstrDir)
         ' With no file yet the reader fails, and its next call opens the file once it is there.
+        Dim pstrFile As String = Path.Combine(pstrDir, "opera6.adr")
+        Dim pOpera As New clsOPERA
         Dim pEntry As New clsOPERA.oStructure
-        Dim pEnter As New ENTER_FILE_OPERA(Path.Combine(pstrDir, "opera6.adr"))
-        Assert.False(New clsOPERA().Opera_BookMarkInfGet(pEntry, pEnter))
-        File.WriteAllText(Path.Combine(pstrDir, "opera6.adr"), String.Join(vbLf, _
+        Dim pEnter As New ENTER_FILE_OPERA(pstrFile)
+        Assert.False(pOpera.Opera_BookMarkInfGet(pEntry, pEnter))
+        File.WriteAllText(pstrFile, String.Join(vbLf, _
             "Opera Hotlist version 2.0", "", "#FOLDER", vbTab & "ID=1", vbTab & "NAME=Trash", "", "-", "", _
             "#URL", vbTab & "ID=2", vbTab & "NAME=Opera", vbTab & "URL=http://o.example/", "", _
             "#URL", vbTab & "ID=3", vbTab & "NAME=Blank", vbTab & "URL=", "", _
             "#URL", vbTab & "ID=4", vbTab & "NAME=日本", vbTab & "URL=http://j.example/", vbTab & "CREATED=1", ""))
-        Assert.True(New clsOPERA().Opera_BookMarkInfGet(pEntry, pEnter))
+        Assert.True(pOpera.Opera_BookMarkInfGet(pEntry, pEnter))
         Assert.Equal("http://o.example/", pEntry.sURL)
         pEnter.FilClose()
 
