@@ -32,7 +32,7 @@ Public Class clsFIREFOX
 
         Try
 
-            If oENTER_FILE.FilOpen(1) = True Then
+            If oENTER_FILE.FilOpen(ENTER_FILE_UTF8.FILE_MODE_READ) = True Then
 
                 bc_Ent_Str = ""
                 If oENTER_FILE.FileReadAll(bc_Ent_Str) = False Then

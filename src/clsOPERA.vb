@@ -20,9 +20,7 @@ Public Class clsOPERA
             ' The file is opened only while iOpenFlg is 0. Later calls read on from the already
             ' open stream.
             If obStructure.iOpenFlg = 0 Then
-                ' ENTER_FILE.FILE_MODE_READ is 1, the same value as
-                ' ENTER_FILE_OPERA.FILE_MODE_READ.
-                If oENTER_FILE.FilOpen(ENTER_FILE.FILE_MODE_READ) = False Then
+                If oENTER_FILE.FilOpen(ENTER_FILE_OPERA.FILE_MODE_READ) = False Then
                     functionReturnValue = False
                     Exit Try
                 End If

@@ -632,7 +632,7 @@ Loop2:                      'チェック中の処理
         Try
             poFILE = New ENTER_FILE(pstrPath & "\profiles.ini")
 
-            If poFILE.FilOpen(1) Then
+            If poFILE.FilOpen(ENTER_FILE.FILE_MODE_READ) Then
 
                 Do
                     pstrline = ""
