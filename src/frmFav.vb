@@ -102,7 +102,7 @@ Public Class frmFav
 
 
         Catch ex As Exception
-            MessageBox.Show("HO00" & "-" & "001" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "001" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
            "HO00-001", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
 
@@ -341,7 +341,7 @@ Loop2:                      'チェック中の処理
 
             GC.Collect()
         Catch ex As Exception
-            MessageBox.Show("HO00" & "-" & "002" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "002" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
             "HO00-002", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
@@ -370,7 +370,7 @@ Loop2:                      'チェック中の処理
             End With
 
         Catch ex As Exception
-            MessageBox.Show("HO00" & "-" & "003" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "003" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
             "HO00-003", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
@@ -386,7 +386,7 @@ Loop2:                      'チェック中の処理
                     Call subFIREFOXfav()
             End Select
         Catch ex As Exception
-            MessageBox.Show("HO00" & "-" & "004" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "004" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
           "HO00-004", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
@@ -423,7 +423,7 @@ Loop2:                      'チェック中の処理
             pSortList = Nothing
             GC.Collect()
         Catch ex As Exception
-            MessageBox.Show("HO00-" & "IE" & "004" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "IE" & "004" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
            "HO00-004", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
@@ -486,7 +486,7 @@ Loop2:                      'チェック中の処理
 
             fnGetFilesMostDeep = True
         Catch ex As Exception
-            MessageBox.Show("HO00" & "-" & "IE" & "005" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "IE" & "005" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
           "HO00-005", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         Finally
         End Try
@@ -520,7 +520,7 @@ Loop2:                      'チェック中の処理
             pSortList = Nothing
             GC.Collect()
         Catch ex As Exception
-            MessageBox.Show("HO00-" & "OP" & "004" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "OP" & "004" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
            "HO00-004", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
@@ -566,7 +566,7 @@ Loop2:                      'チェック中の処理
 
             fnGetFilesMostDeepOpera = True
         Catch ex As Exception
-            MessageBox.Show("HO00-" & "OP" & "005" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "OP" & "005" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
           "HO00-005", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         Finally
         End Try
@@ -605,7 +605,7 @@ Loop2:                      'チェック中の処理
             pSortList = Nothing
             GC.Collect()
         Catch ex As Exception
-            MessageBox.Show("HO00-" & "FF" & "004" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "FF" & "004" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
            "HO00-004", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
@@ -682,7 +682,7 @@ Loop2:                      'チェック中の処理
             pobjFirefox.Firefox_BookMarkInfGet(poENTER, pSortList)
             fnGetFilesMostDeepFF = True
         Catch ex As Exception
-            MessageBox.Show("HO00-" & "FF" & "005" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "FF" & "005" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
           "HO00-005", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         Finally
         End Try
@@ -708,7 +708,7 @@ Loop2:                      'チェック中の処理
             Next
 
         Catch ex As Exception
-            MessageBox.Show("HO00" & "-" & "006" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "006" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
          "HO00-006", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
@@ -722,7 +722,7 @@ Loop2:                      'チェック中の処理
                 Next
             End With
         Catch ex As Exception
-            MessageBox.Show("HO00" & "-" & "007" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
+            MessageBox.Show(gErCd & "007" & GclsMsg.GetMsg(Msg.Err) & ex.Message, _
          "HO00-007", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
