@@ -67,9 +67,7 @@ Public Class frmFav
 
             MsgRes = MessageBox.Show(GclsMsg.GetMsg(Msg.DoCheck), _
            "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-            ' MessageBox.Show returns a DialogResult, and DialogResult.No and MsgBoxResult.No have
-            ' the same value, 7.
-            If MsgRes = MsgBoxResult.No Then
+            If MsgRes = DialogResult.No Then
                 Exit Sub
             End If
 
@@ -154,7 +152,7 @@ Loop1:                      'チェック中の処理
                         ' If the user confirms cancel, the running check is stopped, the loop
                         ' ends, and later rows stay black. If not, the flag is cleared and polling
                         ' goes on.
-                        If MsgRes = MsgBoxResult.Yes Then
+                        If MsgRes = DialogResult.Yes Then
 
                             MessageBox.Show(GclsMsg.GetMsg(Msg.CanInit), _
                                            "中止", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -241,7 +239,7 @@ Loop1:                      'チェック中の処理
                         If ifrmINGcan.blCanFlg Then
                             MsgRes = MessageBox.Show(GclsMsg.GetMsg(Msg.ConfingInit), _
                                                "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                            If MsgRes = MsgBoxResult.Yes Then
+                            If MsgRes = DialogResult.Yes Then
 
                                 MessageBox.Show(GclsMsg.GetMsg(Msg.CanInit), _
                                                "中止", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -280,7 +278,7 @@ Loop2:                      'チェック中の処理
                         If ifrmINGcan.blCanFlg Then
                             MsgRes = MessageBox.Show(GclsMsg.GetMsg(Msg.ConfingInit), _
                                                "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                            If MsgRes = MsgBoxResult.Yes Then
+                            If MsgRes = DialogResult.Yes Then
                                 MessageBox.Show(GclsMsg.GetMsg(Msg.CanInit), _
                                                "中止", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 thrTEST.TaskAbort()
