@@ -11,24 +11,22 @@ Public Class clsFIREFOX
     '戻り値: True:正常 False:異常
     '*****************************************************************************
     Public Function Firefox_BookMarkInfGet( _
-                              ByVal oENTER_FILE As pritelio.ENTER_FILE_UTF8 _
+                              ByVal oENTER_FILE As ENTER_FILE_UTF8 _
                              , ByRef psrList As SortedList _
                              ) As Boolean
 
         Dim bc_i As Integer
         Dim bc_Rtn As Boolean
-        Dim bc_Kakutyousi_Flg As Boolean
         Dim bc_Ent_Str As String
         Dim bc_Reg_Str As String
         Dim bc_Regex As Regex
         Dim matchResult As Match
 
-        bc_Reg_Str = ("<a\s+[^>]*href\s*=\s*(?:""(?<1>[^""]*)""|(?<1>[^\s>]+))[^>]*>(?<2>[^<]*)")
+        bc_Reg_Str = "<a\s+[^>]*href\s*=\s*(?:""(?<1>[^""]*)""|(?<1>[^\s>]+))[^>]*>(?<2>[^<]*)"
 
         bc_Ent_Str = ""
         bc_i = 0
         bc_Rtn = False
-        bc_Kakutyousi_Flg = True
 
         Try
 

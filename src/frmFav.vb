@@ -553,8 +553,8 @@ Loop2:                      'チェック中の処理
                     End If
 
                     ReDim pstrDATA(1)
-                    pstrDATA(0) = (poFileObj.sName)
-                    pstrDATA(1) = (poFileObj.sURL)
+                    pstrDATA(0) = poFileObj.sName
+                    pstrDATA(1) = poFileObj.sURL
                     If Not pstrDATA(1).Trim = "" Then
                         pintIndex += 1
                         pSortList.Add(pintIndex, pstrDATA)
