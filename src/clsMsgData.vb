@@ -17,15 +17,9 @@ Public Class clsMsgData
     End Sub
 
     Public Function GetMsg(pintNo As Integer) As String
-        Dim StrRet As String
-
-        StrRet = ""
-
         ' pintNo must be a key added in subMakeMSG (0 to 23). For an unknown key SortedList
         ' returns Nothing, and ToString then throws.
-        StrRet = slMsgData.Item(pintNo).ToString
-
-        GetMsg = StrRet
+        Return slMsgData.Item(pintNo).ToString
     End Function
 
     Public Sub Final()
