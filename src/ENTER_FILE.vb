@@ -29,8 +29,6 @@ Public Class ENTER_FILE
   ''' <remarks></remarks>
   Function FilOpen(ByVal lMode As Int32) As Boolean
 
-    Dim functionReturnValue As Boolean = False
-
     ' A mode other than 1 or 2 opens nothing and still returns True.
     Select Case lMode
       Case FILE_MODE_READ
@@ -48,8 +46,7 @@ Public Class ENTER_FILE
         End Try
     End Select
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 
@@ -93,8 +90,6 @@ Public Class ENTER_FILE
   ''' <remarks></remarks>
   Function FileRead(ByRef ReadData As String) As Boolean
 
-    Dim functionReturnValue As Boolean = False
-
     Try
 
       ReadData = StReader.ReadLine
@@ -111,8 +106,7 @@ Public Class ENTER_FILE
       Exit Function
     End Try
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 
@@ -127,8 +121,6 @@ Public Class ENTER_FILE
     ''' <returns>True：読めた，False：読めない</returns>
     ''' <remarks></remarks>
     Function FileRead2(ByRef ReadData As String, ByRef iEof As Integer) As Boolean
-
-        Dim functionReturnValue As Boolean = False
 
         Try
 
@@ -147,8 +139,7 @@ Public Class ENTER_FILE
             Exit Function
         End Try
 
-        functionReturnValue = True
-        Return functionReturnValue
+        Return True
 
     End Function
 
@@ -160,8 +151,6 @@ Public Class ENTER_FILE
   ''' <remarks>元データに改行・復帰コードが入っている想定</remarks>
   Function FileWrite(ByVal WriteData As String) As Boolean
 
-    Dim functionReturnValue As Boolean = False
-
     Try
       ' WriteLine adds Environment.NewLine after WriteData.
       StWriter.WriteLine(WriteData)
@@ -169,8 +158,7 @@ Public Class ENTER_FILE
       Exit Function
     End Try
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 

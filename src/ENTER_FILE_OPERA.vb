@@ -27,8 +27,6 @@ Public Class ENTER_FILE_OPERA
   ''' <summary>開く区分 1 ：読込，2 ：書込</summary>
   Function FilOpen(ByVal lMode As Int32) As Boolean
 
-    Dim functionReturnValue As Boolean = False
-
     Select Case lMode
       Case FILE_MODE_READ
         Try
@@ -48,8 +46,7 @@ Public Class ENTER_FILE_OPERA
         End Try
     End Select
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 
@@ -84,8 +81,6 @@ Public Class ENTER_FILE_OPERA
   ''' </summary>
   Function FileRead(ByRef ReadData As String, ByRef iEOF As Integer) As Boolean
 
-    Dim functionReturnValue As Boolean = False
-
     Try
       iEOF = 0
       ReadData = StReader.ReadLine
@@ -103,14 +98,11 @@ Public Class ENTER_FILE_OPERA
       Exit Function
     End Try
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 
   Function FileWrite(ByVal WriteData As String) As Boolean
-
-    Dim functionReturnValue As Boolean = False
 
     Try
       StWriter.WriteLine(WriteData)
@@ -118,8 +110,7 @@ Public Class ENTER_FILE_OPERA
       Exit Function
     End Try
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 

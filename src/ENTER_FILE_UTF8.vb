@@ -26,8 +26,6 @@ Public Class ENTER_FILE_UTF8
 
   Function FilOpen(ByVal lMode As Int32) As Boolean
 
-    Dim functionReturnValue As Boolean = False
-
     ' A mode other than 1 or 2 opens nothing and still returns True.
     Select Case lMode
       Case FILE_MODE_READ
@@ -46,8 +44,7 @@ Public Class ENTER_FILE_UTF8
         End Try
     End Select
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 
@@ -82,8 +79,6 @@ Public Class ENTER_FILE_UTF8
   ''' <summary>ファイルを読込</summary>
   Function FileRead(ByRef ReadData As String, ByRef iEOF As Integer) As Boolean
 
-    Dim functionReturnValue As Boolean = False
-
     Try
       iEOF = 0
       ReadData = StReader.ReadLine
@@ -101,14 +96,11 @@ Public Class ENTER_FILE_UTF8
       Exit Function
     End Try
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 
   Function FileReadAll(ByRef ReadData As String) As Boolean
-
-    Dim functionReturnValue As Boolean = False
 
     Try
       ' Reads from the current position to the end. At the end of the stream ReadToEnd gives "",
@@ -127,15 +119,12 @@ Public Class ENTER_FILE_UTF8
       Exit Function
     End Try
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 
   ''' <summary>ファイルの書込。元データに改行・復帰コードが入っている想定</summary>
   Function FileWrite(ByVal WriteData As String) As Boolean
-
-    Dim functionReturnValue As Boolean = False
 
     Try
       StWriter.WriteLine(WriteData)
@@ -143,8 +132,7 @@ Public Class ENTER_FILE_UTF8
       Exit Function
     End Try
 
-    functionReturnValue = True
-    Return functionReturnValue
+    Return True
 
   End Function
 
