@@ -11,11 +11,11 @@ Public Class clsOPERA
 
         functionReturnValue = True
         Try
-            Dim iFilePoint As Integer
+            Dim iEOF As Integer
             Dim iKbnStartFlg As Integer
             Dim iNameOnFlg As Integer
             Dim iURLOnFlg As Integer
-            iFilePoint = 0
+            iEOF = 0
 
             ' The file is opened only while iOpenFlg is 0. Later calls read on from the already
             ' open stream.
@@ -32,13 +32,13 @@ Public Class clsOPERA
             Do
                 ReadData = ""
 
-                If oENTER_FILE.FileRead(ReadData, iFilePoint) = False Then
+                If oENTER_FILE.FileRead(ReadData, iEOF) = False Then
                     oENTER_FILE.FilClose()
                     obStructure.iEOFFlg = 1
                     obStructure.iOpenFlg = 0
                     Exit Try
                 End If
-                If iFilePoint = 1 Then
+                If iEOF = 1 Then
                     oENTER_FILE.FilClose()
                     obStructure.iEOFFlg = 1
                     obStructure.iOpenFlg = 0
