@@ -106,7 +106,7 @@ Public Class ENTER_FILE_UTF8
       ' Reads from the current position to the end. At the end of the stream ReadToEnd gives "",
       ' and the call still returns True.
       ReadData = StReader.ReadToEnd
-      If ReadData <> ("") AndAlso ReadData = Nothing Then
+      If ReadData <> "" AndAlso ReadData = Nothing Then
         ReadData = ""
         Exit Function
       End If
